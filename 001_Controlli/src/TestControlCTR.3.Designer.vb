@@ -1,0 +1,4 @@
+Partial Class TestControlCTR
+    Inherits System.Windows.Forms.UserControl
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class TestControlCTR
+    Inherits System.Windows.Forms.UserControl
+
+End Class
