@@ -1,5 +1,6 @@
 using it.dratefen.calibrator.desktop.models.Registers;
 using it.dratefen.helpers;
+using it.dratefen.log;
 using it.dratefen.modbus;
 using System;
 using System.Collections.Generic;

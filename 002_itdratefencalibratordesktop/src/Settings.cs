@@ -2,6 +2,7 @@ using it.dratefen.calibrator.desktop.models.Modes;
 using it.dratefen.calibrator.desktop.models.Models;
 using it.dratefen.calibrator.desktop.models.Registers;
 using it.dratefen.helpers;
+using it.dratefen.log;
 using System;
 using System.Collections.Generic;
 

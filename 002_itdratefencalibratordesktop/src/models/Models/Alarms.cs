@@ -1,7 +1,6 @@
 using System.Collections.Generic;
 using it.dratefen.calibrator.desktop.models.Registers;
 using it.dratefen.log;
-using it.dratefen.modbus.Entities;
 
 namespace it.dratefen.calibrator.desktop.models.Models
 {

@@ -1,4 +1,3 @@
-using it.dratefen.modbus.Anotations;
 using System;
 using it.dratefen.types;
 

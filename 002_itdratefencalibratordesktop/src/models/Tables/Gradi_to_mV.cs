@@ -7,7 +7,7 @@ namespace it.dratefen.calibrator.desktop.models.Tables
         public static float GetScaledMeasure(string type, float gradi, float mVCJ)
         {
             int typeDevice = Table_RTD.ModelKey[type];
-            return 0f;
+            return Manager(typeDevice, gradi, mVCJ);
         }
 
         /// <summary>

@@ -203,13 +203,12 @@ namespace it.dratefen.calibrator.desktop.models.Tables
     public class MV_to_Gradi
     {
         /// <summary>
-        /// Looks up the model code, so an unknown type name throws KeyNotFoundException, but the
-        /// result is not used and the method always returns 0.
+        /// Looks up the model code, so an unknown type name throws KeyNotFoundException.
         /// </summary>
         public static float GetScaledMeasure(string type, float mV, float mVCJ)
         {
             var model = Table_RTD.ModelKey[type];
-            return 0f;
+            return Manager(model, mV, mVCJ);
         }
 
         /// <summary>
