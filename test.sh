@@ -1,8 +1,11 @@
 #!/usr/bin/env bash
-# Builds everything (stand-ins included) and runs every test project of Suite.slnx under Mono.
-# The WinForms tests need a display: without one, the run goes through xvfb-run.
+# Builds everything (stand-ins and the pty shim included) and runs every test project of
+# Suite.slnx under Mono, with the pty shim preloaded. The tests start the serial stand-ins they
+# use. The WinForms tests need a display: without one, the run goes through xvfb-run.
 set -euo pipefail
 cd "$(dirname "$0")"
+gcc -shared -fPIC -O2 -o stubs/serial/ptyshim.so stubs/serial/ptyshim.c -ldl
+export LD_PRELOAD=$PWD/stubs/serial/ptyshim.so MONO_IOMAP=all
 run=()
 if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a); fi
 "${run[@]}" dotnet test Suite.slnx "$@"

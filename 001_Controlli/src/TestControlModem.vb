@@ -93,7 +93,9 @@ Public Class TestControlModem
             ' The reply is read even when Send_AT returned an error.
             txtReplySendAT.Text = mModem.Get_Next_Reply()
         ElseIf Tab = 2 Then
-            Exit Sub
+            If mModem.Invia_SMS(txtSMSnumb.Text, txtSMS.Text) <> 0 Then
+                MessageBox.Show("Error on sending SMS", "Error", MessageBoxButtons.OK)
+            End If
         ElseIf Tab = 3 Then
             Dim sms As New ArrayList
             If mModem.Ricevi_SMS(sms) <> 0 Then

@@ -89,7 +89,8 @@ Public Class clsSeriale
         ' With nothing buffered the bound is -1, which gives an empty array rather than Nothing.
         ReDim Preserve readBuf(to_read - 1)
 
-        mCom.Read(readBuf, 0, to_read)
+        ' Mono's SerialPort waits for data even on a zero-length read, and throws at the timeout.
+        If to_read > 0 Then mCom.Read(readBuf, 0, to_read)
         If mLog IsNot Nothing Then
             ' Empty reads are not logged.
             If to_read > 0 Then
