@@ -8,4 +8,5 @@ gcc -shared -fPIC -O2 -o stubs/serial/ptyshim.so stubs/serial/ptyshim.c -ldl
 export LD_PRELOAD=$PWD/stubs/serial/ptyshim.so MONO_IOMAP=all
 run=()
 if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a); fi
-"${run[@]}" dotnet test Suite.slnx "$@"
+dotnet build Suite.slnx
+"${run[@]}" dotnet test Suite.slnx --no-build "$@"
