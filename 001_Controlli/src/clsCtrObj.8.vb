@@ -44,7 +44,7 @@ Partial Public Class clsCtrObj
             End Get
             Set(ByVal value As Byte)
                 If value >= 0 And value < 100 Then objValue(8) = value _
-                Else : Throw New ApplicationException(CTR_error_value_not_allowed)
+                Else Throw New ApplicationException(CTR_error_value_not_allowed)
             End Set
         End Property
 
@@ -301,7 +301,7 @@ Partial Public Class clsCtrObj
                 ' Or and stays within a Byte. Example: low bits &H05 with type 2 give &H45.
                 If value >= &H1 And value <= &H4 Then _
                     objValue(0) = (objValue(0) And &H1F) + value * (&H10 * &H2) _
-                Else : Throw New ApplicationException(CTR_error_value_not_allowed)
+                Else Throw New ApplicationException(CTR_error_value_not_allowed)
             End Set
         End Property
 
@@ -371,7 +371,7 @@ Partial Public Class clsCtrObj
             Set(ByVal value As Byte)
                 If value >= &H1 And value <= &H4 Then _
                     objDefault(0) = (objDefault(0) And &H1F) + value * (&H10 * &H2) _
-                Else : Throw New ApplicationException(CTR_error_value_not_allowed)
+                Else Throw New ApplicationException(CTR_error_value_not_allowed)
             End Set
         End Property
 

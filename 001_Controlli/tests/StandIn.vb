@@ -2,6 +2,9 @@ Imports System.Diagnostics
 Imports System.IO
 Imports System.Linq
 
+' The tests share one WinForms message loop and start stand-ins: they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' A device stand-in started through stubs/serial/standin.sh on a socat pty pair, linked at a
 ''' /dev/ttyUSBn name; what it writes to stderr is collected in Output. Dispose stops it.
@@ -61,6 +64,16 @@ Public Class Gui
         Pump(200)
         Return form
     End Function
+
+    ''' <summary>Brings the button's tab pages to the front, then clicks it.</summary>
+    Public Shared Sub Click(button As Button)
+        Dim parent As Control = button.Parent
+        Do While parent IsNot Nothing
+            If TypeOf parent Is TabPage Then CType(parent.Parent, TabControl).SelectedTab = CType(parent, TabPage)
+            parent = parent.Parent
+        Loop
+        button.PerformClick()
+    End Sub
 
     Public Shared Sub Pump(ms As Integer)
         Dim until = Now.AddMilliseconds(ms)
