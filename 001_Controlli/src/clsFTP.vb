@@ -202,9 +202,8 @@ Public Class clsFTP
                     'cancella tutti i files trovati nella dir
                     Dim ftpfiles(0) As String
                     For i As Integer = 0 To files.Length - 1
-                        ' The name is taken from the last space of the detailed listing line
-                        ' onward, and that space is kept.
-                        ftpfiles(0) = dir & "/" & files(i).Substring(files(i).LastIndexOf(" "))
+                        ' The name is taken after the last space of the detailed listing line.
+                        ftpfiles(0) = dir & "/" & files(i).Substring(files(i).LastIndexOf(" ") + 1)
                         'root + nome della dir se è una dir allora ric
                         If files(i).StartsWith("d") Then
                             'ric per le dir
