@@ -19,7 +19,7 @@ namespace it.dratefen.calibrator.desktop
     {
         public string Firmware { get; private set; }
         public string Hardware { get; private set; }
-        public string SerialNumber { get; private set; }
+        public string SerialNumber { get; set; }
         public string Port { get { return conn.Current; } }
         public bool Connected { get; private set; }
 
@@ -171,19 +171,20 @@ namespace it.dratefen.calibrator.desktop
         }
         public void Connect()
         {
-            // A paused bus keeps its reads, so it is resumed and the last mode is sent again
-            // instead of fully reloading.
+            // A paused bus keeps its reads, so the port that Pause closed is opened again, the bus
+            // is resumed and the last mode is sent again instead of fully reloading.
             if (Bus.Status != TaskStatus.BUS_PAUSED) { 
                 
                 conn.Connect();
                 Reload(false);
-                Connected = true;
             }
             else
             {
+                conn.Connect();
                 Bus.Resume();
                 ChangeMode(Mode.Modality);
             }
+            Connected = true;
             raiseEvent("Connected");
         }
         /// <summary>

@@ -1,5 +1,5 @@
 // Stand-in for the maker's it.dratefen.log library (served by no registry): the calls the
-// calibrator makes, written to the console.
+// calibrator makes, written to the console's error stream.
 using System;
 using System.Diagnostics;
 
@@ -17,7 +17,7 @@ namespace it.dratefen.log
         private static void Write(string level, string format, object[] args)
         {
             string text = args == null || args.Length == 0 ? format : string.Format(format, args);
-            Console.WriteLine("{0:HH:mm:ss.fff} {1} {2}", DateTime.Now, level, text);
+            Console.Error.WriteLine("{0:HH:mm:ss.fff} {1} {2}", DateTime.Now, level, text);
         }
     }
 

@@ -163,8 +163,9 @@ namespace it.dratefen.calibrator.desktop.models
                 {
                     this.ChangeStatus(TaskStatus.BUS_READING);
                     Logs.Debug("READING {0} FROM CHANNEL {1}...", ReadQueue.Count(), channel);
-                    // Snapshot taken before reading. The list is cleared only after every read
-                    // succeeded, so a failure keeps the one-off reads for the next pass.
+                    // Snapshot taken before reading. Its reads leave the list only after every read
+                    // succeeded, so a failure keeps them for the next pass, and reads queued
+                    // meanwhile wait for it.
                     var onceQueue = HelperList.CloneList(this.ReadOnceQueue);
                     foreach (ModbusRegister reg in this.ReadQueue.Keys)
                     {
@@ -175,7 +176,7 @@ namespace it.dratefen.calibrator.desktop.models
                     {
                         AddToMap(reg);
                     }
-                    this.ReadOnceQueue.Clear();
+                    this.ReadOnceQueue.RemoveRange(0, onceQueue.Count);
                     // Set only after a complete pass, and from then on it narrows IsChannel.
                     this.boot = true;
                 }
@@ -211,9 +212,9 @@ namespace it.dratefen.calibrator.desktop.models
                 if (this.CommandQueue.Count > 0)
                 {
                     this.ChangeStatus(TaskStatus.BUS_COMMAND);
-                    // Iterates a snapshot. The queue is cleared only after all commands went out,
+                    // Iterates a snapshot. Its commands leave the queue only after all went out,
                     // so after a failure the whole list is sent again next cycle, including
-                    // commands already sent.
+                    // commands already sent; commands queued meanwhile wait for the next cycle.
                     List<CommandQueueElement> clone = HelperList.CloneList(this.CommandQueue);
                     Logs.Debug("SENDING {0} COMMANDS...", clone.Count);
                     foreach (it.dratefen.calibrator.desktop.models.CommandQueueElement command in clone)
@@ -221,7 +222,7 @@ namespace it.dratefen.calibrator.desktop.models
                         this.sendCommand(command.code, command.data);
                         Logs.Debug("COMMAND {0} SENT WITH {1} ARGUMENT(S): {2}", command.code, command.data.Length, string.Join(";", command.data));
                     }
-                    this.CommandQueue.Clear();
+                    this.CommandQueue.RemoveRange(0, clone.Count);
                 }
             }
             catch (Exception ex)
@@ -255,7 +256,7 @@ namespace it.dratefen.calibrator.desktop.models
                     {
                         this.conn.Write(ob, clone[ob]);
                     }
-                    this.WriteQueue.Clear();
+                    foreach (ModbusRegister ob in clone.Keys) this.WriteQueue.Remove(ob);
                 }
             }
             catch (Exception ex)
