@@ -7,11 +7,8 @@ Public Class CtrTests
     Private Shared Function OpenControl(device As String) As TestControlCTR
         Dim ctl As New TestControlCTR
         Gui.Host(ctl)
-        Gui.Click(ctl.btnGetSerialPorts)
-        ctl.cmbPorts.SelectedItem = device
-        ctl.cmbBaudRate.SelectedItem = "9600"
         ctl.txtTimeout.Text = "1500"
-        Gui.Click(ctl.btnOpen)
+        Gui.OpenPort(ctl.cmbPorts, ctl.cmbBaudRate, ctl.btnGetSerialPorts, ctl.btnOpen, device)
         Return ctl
     End Function
 

@@ -4,20 +4,12 @@ Imports Controlli
 Public Class SerialModemTests
     Private Const ModemExe = "stubs/ModemStandIn/bin/Debug/net48/ModemStandIn.exe"
 
-    Private Shared Sub OpenPort(ports As ComboBox, baud As ComboBox, getPorts As Button, open As Button, device As String)
-        getPorts.PerformClick()
-        Assert.Contains(device, ports.Items.Cast(Of String))
-        ports.SelectedItem = device
-        baud.SelectedItem = "9600"
-        open.PerformClick()
-    End Sub
-
     <Fact>
     Public Sub SerialControlSendsReceivesAndLogs()
         Using modem As New StandIn("/dev/ttyUSB10", ModemExe)
             Dim ctl As New TestControlSeriale
             Using Gui.Host(ctl)
-                OpenPort(ctl.cmbPorts, ctl.cmbBaudRate, ctl.btnGetSerialPorts, ctl.btnOpen, modem.Device)
+                Gui.OpenPort(ctl.cmbPorts, ctl.cmbBaudRate, ctl.btnGetSerialPorts, ctl.btnOpen, modem.Device)
                 ctl.txtSend.Text = "65 84 13"
                 ctl.btnSend.PerformClick()
                 Gui.Pump(700)
@@ -41,7 +33,7 @@ Public Class SerialModemTests
         Using modem As New StandIn("/dev/ttyUSB11", ModemExe)
             Dim ctl As New TestControlModem
             Using Gui.Host(ctl)
-                OpenPort(ctl.cmbPorts, ctl.cmbBaudRate, ctl.btnGetSerialPorts, ctl.btnOpen, modem.Device)
+                Gui.OpenPort(ctl.cmbPorts, ctl.cmbBaudRate, ctl.btnGetSerialPorts, ctl.btnOpen, modem.Device)
                 ctl.TabControl1.SelectedIndex = 2
                 ctl.txtSMSnumb.Text = "+393331234567"
                 ctl.txtSMS.Text = "Reading at 12:00"

@@ -75,6 +75,15 @@ Public Class Gui
         button.PerformClick()
     End Sub
 
+    ''' <summary>Lists the ports, picks the device at 9600 baud and opens it, as a user would.</summary>
+    Public Shared Sub OpenPort(ports As ComboBox, baud As ComboBox, getPorts As Button, open As Button, device As String)
+        Click(getPorts)
+        Assert.Contains(device, ports.Items.Cast(Of String))
+        ports.SelectedItem = device
+        baud.SelectedItem = "9600"
+        Click(open)
+    End Sub
+
     Public Shared Sub Pump(ms As Integer)
         Dim until = Now.AddMilliseconds(ms)
         Do While Now < until

@@ -21,7 +21,7 @@ Module Meter
     Private pukC() As Byte
     Private authenticated As Boolean = False
     Private pdr() As Byte = {&H1, &H23, &H45, &H67, &H89, &H1, &H23}
-    Public Written As New Dictionary(Of String, Byte())
+    Private written As New Dictionary(Of String, Byte())
 
     Sub Main(args As String())
         If args.Length > 0 Then key = Enumerable.Range(0, 8).Select(Function(i) Convert.ToByte(args(0).Substring(i * 2, 2), 16)).ToArray()
@@ -111,7 +111,7 @@ Module Meter
                 Refuse(request, BadPassword)
             Else
                 Dim name = If(func = &H57, String.Format("write {0:X2}{1:X2}", request(21), request(22)), "execute")
-                Written(name) = request.Skip(17).Take(122).ToArray()
+                written(name) = request.Skip(17).Take(122).ToArray()
                 Console.Error.WriteLine("Kept {0}: {1}", name, BitConverter.ToString(request, 17, 40))
                 Reply(request, ACK, request(7), data)
             End If

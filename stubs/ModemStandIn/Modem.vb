@@ -39,7 +39,12 @@ Module Modem
     End Sub
 
     Private Sub Receive(number As String, time As String, text As String)
-        store.Add(If(store.Count = 0, 1, store.Keys.Last() + 1), New Sms With {.Status = "REC UNREAD", .Number = number, .Time = time, .Text = text})
+        Keep(New Sms With {.Status = "REC UNREAD", .Number = number, .Time = time, .Text = text})
+    End Sub
+
+    ' Stores a message at the index after the highest one held.
+    Private Sub Keep(message As Sms)
+        store.Add(If(store.Count = 0, 1, store.Keys.Last() + 1), message)
     End Sub
 
     Private Sub Write(text As String)
@@ -136,7 +141,7 @@ Module Modem
             End If
             reference += 1
             Console.Error.WriteLine("SMS {0} kept for {1}: {2}", reference, number, text)
-            store.Add(If(store.Count = 0, 1, store.Keys.Last() + 1), New Sms With {.Status = "STO SENT", .Number = number.ToString(), .Time = DateTime.Now.ToString("yy/MM/dd,HH:mm:ss+00"), .Text = text})
+            Keep(New Sms With {.Status = "STO SENT", .Number = number.ToString(), .Time = DateTime.Now.ToString("yy/MM/dd,HH:mm:ss+00"), .Text = text})
             Reply("+CMGS: " & reference)
             Reply("OK")
         Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is IndexOutOfRangeException
