@@ -157,6 +157,10 @@ public class DeviceTests : IClassFixture<CalibratorStandIn>
     {
         Run(msc =>
         {
+            // Earlier writes leave freed slots in the bus's write queue.
+            msc.Generation.TC = 345.5f; msc.Generation.Voltage = 7.25f; msc.Generation.Current = 4.5f;
+            msc.Settings.DataloggerSampleRateValue = 45;
+            Settle(msc);
             msc.SerialNumber = "456_7890";
             Assert.True(msc.WriteSerialNumber());
             Settle(msc);

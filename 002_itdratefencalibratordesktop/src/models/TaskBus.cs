@@ -249,14 +249,14 @@ namespace it.dratefen.calibrator.desktop.models
                 {
                     this.ChangeStatus(TaskStatus.BUS_WRITING);
                     // Same pattern as commands: after a failure every queued write is repeated
-                    // next cycle.
+                    // next cycle; writes queued meanwhile wait for the next cycle, in their order.
                     Dictionary<ModbusRegister, ushort[]> clone = HelperList.CloneDictionary(this.WriteQueue);
                     Logs.Debug("SENDING {0} WRITES...", clone.Count);
                     foreach (ModbusRegister ob in clone.Keys)
                     {
                         this.conn.Write(ob, clone[ob]);
                     }
-                    foreach (ModbusRegister ob in clone.Keys) this.WriteQueue.Remove(ob);
+                    this.WriteQueue = this.WriteQueue.Where(w => !clone.ContainsKey(w.Key)).ToDictionary(w => w.Key, w => w.Value);
                 }
             }
             catch (Exception ex)
