@@ -106,17 +106,17 @@ Partial Public Class TestControlCTR
         txtOL_stopmese_auth.Text = mCTR.mOL.objValStopMonth.ToString
         txtOL_stopgiorno_auth.Text = mCTR.mOL.objValStopDay.ToString
         txtShift_auth.Text = mCTR.mShift.objVal.ToString
-        txtDiagn_auth.Text = mCTR.mDiagn.objVal.ToString
+        txtDiagn_auth.Text = mCTR.mDiagn.objVal.ToString("X8")
         txtOFG_auth.Text = mCTR.mOFG.objVal.ToString
         txtNEM_auth.Text = mCTR.mNEM.objVal.ToString
         txtSD_auth.Text = mCTR.mSD.objVal.ToString
         txtID_PTC_auth.Text = mCTR.mID_PT.objValPT_c.ToString
         txtID_PTPRE_auth.Text = mCTR.mID_PT.objValPT_pre.ToString
         txtID_PTF_auth.Text = mCTR.mID_PT.objValPT_f.ToString
-        txtID_PTDEV_auth.Text = mCTR.mID_PT.objValDEV.ToString
+        txtID_PTDEV_auth.Text = String.Format("{0:0000}/{1:00}/{2:00}", 2000 + mCTR.mID_PT.objValBytes(6), mCTR.mID_PT.objValBytes(7), mCTR.mID_PT.objValBytes(8))
         txtID_SFTW_C_auth.Text = mCTR.mID_SFTW.objValSoftC.ToString
         txtID_SFTW_F_auth.Text = mCTR.mID_SFTW.objValSoftF.ToString
-        txtID_SFTW_dev_auth.Text = String.Format("{0:00}/{1:00}/{2:00}", mCTR.mID_SFTW.objValDay, mCTR.mID_SFTW.objValMonth, mCTR.mID_SFTW.objValYear)
+        txtID_SFTW_dev_auth.Text = String.Format("{0:0000}/{1:00}/{2:00}", 2000 + mCTR.mID_SFTW.objValYear, mCTR.mID_SFTW.objValMonth, mCTR.mID_SFTW.objValDay)
     End Sub
 
     ''' <summary>
@@ -158,7 +158,7 @@ Partial Public Class TestControlCTR
 
     ''' <summary>
     ''' The firmware download as an execute function: CIA (5 characters), firmware ID (4), software
-    ''' name (10, padded with spaces), then day, month and year of entry into force.
+    ''' name (10, padded with spaces), then year, month and day of entry into force.
     ''' </summary>
     Private Sub btnDownloadFW_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownloadFW.Click
         Dim ascii As New System.Text.ASCIIEncoding
@@ -166,9 +166,9 @@ Partial Public Class TestControlCTR
         data.AddRange(ascii.GetBytes(txtDownloadFWCIA.Text.PadRight(5)))
         data.AddRange(ascii.GetBytes(txtDownloadFWID.Text.PadRight(4)))
         data.AddRange(ascii.GetBytes(txtDownloadFWNome.Text.PadRight(10)))
-        data.Add(CByte(numDownloadFWGiorno.Value))
-        data.Add(CByte(numDownloadFWMese.Value))
         data.Add(CByte(numDownloadFWAnno.Value))
+        data.Add(CByte(numDownloadFWMese.Value))
+        data.Add(CByte(numDownloadFWGiorno.Value))
         Dim reply() As Byte = mCTR.send_execute_function(data.ToArray, CByte(numDownloadFWWDB.Value), 0)
         ShowReply(reply, txtDownloadFWReply, txtDownloadFWNACK, 8)
     End Sub
