@@ -60,7 +60,7 @@ Public Class TestControlFTP
     End Sub
 
     Private Function getFTPName(ByRef f As String) As String
-        Return f.Substring(f.LastIndexOf(" "))
+        Return f.Substring(f.LastIndexOf(" ") + 1)
     End Function
 
     Private Sub btnDelDir_Click(sender As Object, e As EventArgs) Handles btnDelDir.Click

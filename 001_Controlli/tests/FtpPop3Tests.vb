@@ -76,11 +76,12 @@ Public Class FtpPop3Tests
             ctl.txtAddr.Text = "127.0.0.1"
             ctl.txtPsw.Text = Password
             ctl.btnGetDir.PerformClick()
-            Dim folder = ctl.remoteDir.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text.Trim() = "PROVAMAX")
+            Assert.DoesNotContain(ctl.remoteDir.Nodes.Cast(Of TreeNode), Function(n) n.Text.StartsWith(" "))
+            Dim folder = ctl.remoteDir.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "PROVAMAX")
             Assert.Equal(1, folder.ImageIndex)
             ctl.btnDelDir.PerformClick()
             ctl.btnGetDir.PerformClick()
-            Assert.DoesNotContain(ctl.remoteDir.Nodes.Cast(Of TreeNode), Function(n) n.Text.Trim() = "PROVAMAX")
+            Assert.DoesNotContain(ctl.remoteDir.Nodes.Cast(Of TreeNode), Function(n) n.Text = "PROVAMAX")
             Gui.Pump(300)
             Assert.Contains("Directory delete done : ftp://127.0.0.1/PROVAMAX/", ctl.txtLog.Text)
         End Using
@@ -130,8 +131,12 @@ Public Class FtpPop3Tests
         pop3.setPOP3server("127.0.0.1", 110, "user01", Password, 5000)
         Assert.Equal(1, pop3.getPOP3emails())
         Assert.Equal("Test 1", pop3.getEmailSubject(1))
+        ' Split on CR, the body's lines keep the LF of their CRLF.
+        Assert.Equal({"Meter 1", vbLf & "Reading 11", vbLf}, pop3.getEmailBody(1).Cast(Of String))
         Dim eml = Path.GetTempFileName()
         pop3.getEmailMessage(1).SaveToMIMEEmailFile(eml, True)
         Assert.Contains("Subject: Test 1", File.ReadAllText(eml))
+        ' The fetch deleted the message: the mailbox is empty.
+        Assert.Equal(0, pop3.getPOP3emails())
     End Sub
 End Class

@@ -14,13 +14,14 @@ Namespace OpenPOP.MIMEParser
             End Get
         End Property
 
-        ' The text of each text part of the message, in order.
+        ' The text of each text part of the message, in order, with the message's CRLF line ends
+        ' (MimeKit's text has LF line ends only).
         Public ReadOnly Property MessageBody As ArrayList
             Get
                 Dim bodies As New ArrayList
                 For Each part In mMessage.BodyParts
                     Dim text = TryCast(part, MimeKit.TextPart)
-                    If text IsNot Nothing Then bodies.Add(text.Text)
+                    If text IsNot Nothing Then bodies.Add(text.Text.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf))
                 Next
                 Return bodies
             End Get

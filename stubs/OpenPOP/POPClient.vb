@@ -31,9 +31,10 @@ Namespace OpenPOP.POP3
             Return New OpenPOP.MIMEParser.Message(mClient.GetMessage(index - 1))
         End Function
 
-        ' Marks every message for deletion; the server removes them when the session ends.
+        ' Marks every message for deletion; the server removes them when the session ends. An
+        ' empty mailbox has nothing to mark.
         Public Sub DeleteAllMessages()
-            mClient.DeleteMessages(0, mClient.Count)
+            If mClient.Count > 0 Then mClient.DeleteMessages(0, mClient.Count)
         End Sub
     End Class
 End Namespace
