@@ -7,7 +7,8 @@ Imports System.Linq
 
 ''' <summary>
 ''' A device stand-in started through stubs/serial/standin.sh on a socat pty pair, linked at a
-''' /dev/ttyUSBn name; what it writes to stderr is collected in Output. Dispose stops it.
+''' /dev/ttyUSBn name (or by a command that links it itself); what it writes to stderr is
+''' collected in Output. Dispose stops it.
 ''' </summary>
 Public Class StandIn
     Implements IDisposable
@@ -18,9 +19,13 @@ Public Class StandIn
     Private ReadOnly mOutput As New Text.StringBuilder
 
     Public Sub New(device As String, exe As String, ParamArray args As String())
+        Me.New(device, {"bash", Path.Combine(Root, "stubs/serial/standin.sh"), device, "mono", Path.Combine(Root, exe)}.Concat(args))
+    End Sub
+
+    ''' <summary>Runs a command that links the device itself, such as tests/modbus_slave.py.</summary>
+    Public Sub New(device As String, command As IEnumerable(Of String))
         Me.Device = device
-        Dim words = {Path.Combine(Root, "stubs/serial/standin.sh"), device, "mono", Path.Combine(Root, exe)}.Concat(args)
-        Dim info As New ProcessStartInfo("bash", String.Join(" ", words)) With {.UseShellExecute = False, .RedirectStandardError = True}
+        Dim info As New ProcessStartInfo(command.First(), String.Join(" ", command.Skip(1))) With {.UseShellExecute = False, .RedirectStandardError = True}
         mProcess = Process.Start(info)
         AddHandler mProcess.ErrorDataReceived, Sub(s, e)
                                                    SyncLock mOutput
