@@ -10,7 +10,7 @@ from pymodbus.transaction import ModbusRtuFramer
 device = sys.argv[1]
 other = "/tmp/modbus-slave-" + os.path.basename(device)
 socat = subprocess.Popen(["socat", f"PTY,link={device},raw,echo=0", f"PTY,link={other},raw,echo=0"])
-signal.signal(signal.SIGTERM, lambda *_: (socat.terminate(), os._exit(0)))
+signal.signal(signal.SIGTERM, lambda *_: (socat.terminate(), socat.wait(), os._exit(0)))
 while not os.path.exists(other):
     time.sleep(0.05)
 co, di, ir = ([int(v) for v in a.split(",")] for a in sys.argv[2:5])
