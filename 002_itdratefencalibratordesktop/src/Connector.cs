@@ -136,9 +136,8 @@ namespace it.dratefen.calibrator.desktop
                 debug = true;
                 byte[] machineId = Read(RegisterMap.MachineId);
 
-                // The test passes if either byte matches, so a reply with only a zero low byte
-                // also counts as a device.
-                if (machineId[1] == machine_id_msb || machineId[0] == machine_id_lsb)
+                // The test passes only if both bytes match the expected machine id.
+                if (machineId[1] == machine_id_msb && machineId[0] == machine_id_lsb)
                 {
                     OnPortScan?.Invoke(this, new PortScanEventArgs { port = port, message = "FOUND" });
                     // The port is released before MSC opens it with its own connector, since a

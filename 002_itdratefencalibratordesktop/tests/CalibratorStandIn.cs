@@ -6,7 +6,8 @@ using System.Threading;
 
 /// <summary>
 /// The calibrator stand-in, started through stubs/serial/standin.sh on a socat pty pair linked at
-/// Device, for the tests of one class; what it writes to stderr is collected in Output.
+/// Device, for the tests of one class, or at another device with the machine id that args give;
+/// what it writes to stderr is collected in Output.
 /// </summary>
 public sealed class CalibratorStandIn : IDisposable
 {
@@ -14,17 +15,19 @@ public sealed class CalibratorStandIn : IDisposable
     private readonly Process process;
     private readonly StringBuilder output = new StringBuilder();
 
-    public CalibratorStandIn()
+    public CalibratorStandIn() : this(Device) { }
+
+    internal CalibratorStandIn(string device, params string[] args)
     {
         var root = AppDomain.CurrentDomain.BaseDirectory;
         while (!File.Exists(Path.Combine(root, "Suite.slnx"))) root = Path.GetDirectoryName(root.TrimEnd('/'));
-        var info = new ProcessStartInfo("bash", string.Join(" ", Path.Combine(root, "stubs/serial/standin.sh"), Device, "mono",
-            Path.Combine(root, "stubs/CalibratorStandIn/bin/Debug/net48/CalibratorStandIn.exe")))
+        var info = new ProcessStartInfo("bash", string.Join(" ", Path.Combine(root, "stubs/serial/standin.sh"), device, "mono",
+            Path.Combine(root, "stubs/CalibratorStandIn/bin/Debug/net48/CalibratorStandIn.exe"), string.Join(" ", args)))
         { UseShellExecute = false, RedirectStandardError = true };
         process = Process.Start(info);
         process.ErrorDataReceived += (s, e) => { lock (output) output.AppendLine(e.Data); };
         process.BeginErrorReadLine();
-        for (int i = 0; i < 100 && !File.Exists(Device); i++) Thread.Sleep(100);
+        for (int i = 0; i < 100 && !File.Exists(device); i++) Thread.Sleep(100);
     }
 
     public string Output { get { lock (output) return output.ToString(); } }

@@ -43,7 +43,8 @@ public class DeviceTests : IClassFixture<CalibratorStandIn>
         var connector = new Connector();
         var scans = new List<PortScanEventArgs>();
         connector.OnPortScan += (s, e) => scans.Add(e);
-        connector.Discover();
+        // Another device at the same address whose machine id matches only in its zero low byte.
+        using (new CalibratorStandIn("/dev/ttyUSB21", "1200")) connector.Discover();
         Assert.Contains(scans, e => e.port == Device && e.message == "FOUND");
         Assert.DoesNotContain(scans, e => e.port != Device && e.message == "FOUND");
         Assert.Equal("1.2.3.4", connector.Discovered.Single().Firmware);

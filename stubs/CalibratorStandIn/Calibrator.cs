@@ -1,8 +1,8 @@
 // Stand-in for the calibrator device, for the calibrator model's jobs: run on the program side of
 // a socat pty pair (stubs/serial/standin.sh), it is a Modbus RTU slave at address 25 on
 // stdin/stdout. Its holding registers follow the project's RegisterMap: identity (machine id
-// 0x7F00, firmware, hardware, serial number), a measure block, a generation block and the ramp
-// registers. Function 3 reads, 6 and 16 write and keep; a write to the command register applies
+// 0x7F00, or the hex id of its argument, firmware, hardware, serial number), a measure block, a
+// generation block and the ramp registers. Function 3 reads, 6 and 16 write and keep; a write to the command register applies
 // the command with its arguments from Aux1/Aux2/Aux3. Function 20 (file 1) serves a datalogger,
 // and the text bootloader ("boot get", "boot sig", "boot fls") takes a firmware image. What it
 // applies and receives is written to stderr.
@@ -41,9 +41,9 @@ static class Calibrator
 
     static void SetFloat(int register, float value) { SetInt(register, BitConverter.ToInt32(BitConverter.GetBytes(value), 0)); }
 
-    static void Main()
+    static void Main(string[] args)
     {
-        SetReg(1, 0x7F00);
+        SetReg(1, args.Length > 0 ? Convert.ToUInt16(args[0], 16) : (ushort)0x7F00);
         SetReg(2, 0x0102);                      // firmware 1.2.3.4, shown as "b.a.d.c"
         SetReg(3, 0x0304);
         SetReg(10, 3);                          // hardware 03
