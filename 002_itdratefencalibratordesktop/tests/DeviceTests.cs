@@ -129,6 +129,8 @@ public class DeviceTests : IClassFixture<CalibratorStandIn>
             Assert.True(g.PulsePaused);
             Assert.Equal(0, g.PulseCounterRemaining);
             foreach (var mode in new[] { 2, 4, 1 }) Assert.Contains("command 9 applied with " + mode + " ", device.Output);
+            msc.Close();
+            Run(again => { Settle(again); Assert.Equal(70000, again.Generation.PulseCount); });
         });
     }
 

@@ -231,6 +231,7 @@ namespace it.dratefen.calibrator.desktop.models.Models
 				// Any set bit under the pause mask counts as paused.
 				PulsePaused = (genFlags & Flags.MASK_GENERATION_PAUSE) > 0;
 				PulseCounterRemaining = ToInt(RegisterMap.GenPulseCounterRemaining, block);
+				pulse_count = ToInt(RegisterMap.GenPulseCount, block);
 				pulse_ton = ToInt(RegisterMap.GenPulseTimeON, block);
 				pulse_toff = ToInt(RegisterMap.GenPulseTimeOFF, block);
 				von = ToFloat(RegisterMap.GenPulseHi, block);
