@@ -421,14 +421,14 @@ namespace it.dratefen.calibrator.desktop.models.Registers
 
         public static readonly ModbusRegister GenNTCmV = new ModbusRegister()
         {
-            Register = 225,
-            MeasureType = typeof(float),
-            IsTemperature = true
+            Register = 225, MeasureType = typeof(float)
         };
 
         public static readonly ModbusRegister GenNTC = new ModbusRegister()
         {
-            Register = 227, MeasureType = typeof(float)
+            Register = 227,
+            MeasureType = typeof(float),
+            IsTemperature = true
         };
 
         public static readonly ModbusRegister GenRtd = new ModbusRegister()
