@@ -64,7 +64,7 @@ namespace it.dratefen.calibrator.desktop.models.Tables
                     new Ranges(){ Min = -50.1, Max = 1768.2 }
                 },
                 { "ThermocoupleB",
-                    new Ranges(){ Min = 250.1, Max = 1820.1 }
+                    new Ranges(){ Min = 249.9, Max = 1820.1 }
                 },
                 { "Pt100_2W",
                     new Ranges(){ Min = -200.1, Max = 850.1 }
