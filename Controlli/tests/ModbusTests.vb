@@ -12,7 +12,7 @@ Public Class ModbusTests
 
     <Fact>
     Public Sub CoilsInputsAndRegistersReadAndWriteOnAGenericSlave()
-        Dim slave = {"/usr/bin/python3", Path.Combine(StandIn.Root, "001_Controlli/tests/modbus_slave.py"), Device, "1,0,1,1,0,0,0,0,1,1", "0,1,1", "300,65535"}
+        Dim slave = {"/usr/bin/python3", Path.Combine(StandIn.Root, "Controlli/tests/modbus_slave.py"), Device, "1,0,1,1,0,0,0,0,1,1", "0,1,1", "300,65535"}
         Using New StandIn(Device, slave)
             Dim com As New clsSeriale
             com.Serial_Open(Device, 9600, Parity.None, 8, StopBits.One, 1000, Handshake.None)
