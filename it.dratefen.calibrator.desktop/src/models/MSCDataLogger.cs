@@ -99,8 +99,8 @@ namespace it.dratefen.calibrator.desktop.models
             {
                 byte[] infoArray = BitConverter.GetBytes(block[6]);
                 int timestamp = ToSwappedInt32(block[0], block[1]);
-                float primary = ToSwappedDouble(block[2], block[3]);
-                float secondary = ToSwappedDouble(block[4], block[5]);
+                float primary = ToSwappedSingle(block[2], block[3]);
+                float secondary = ToSwappedSingle(block[4], block[5]);
                 uint index = ToSwappedUInt32(block[7]);
                 byte channel = infoArray[1];
                 byte func = infoArray[0];
@@ -123,10 +123,9 @@ namespace it.dratefen.calibrator.desktop.models
             return BitConverter.ToInt32(new byte[4] { b1[1], b1[0], 0, 0}, 0) << 16 | num1;
         }
         /// <summary>
-        /// Produces an IEEE single, despite the name, from two swapped words in the same
-        /// low-then-high order.
+        /// Produces an IEEE single from two swapped words in the same low-then-high order.
         /// </summary>
-        private float ToSwappedDouble(int block0, int block1)
+        private float ToSwappedSingle(int block0, int block1)
         {
             byte[] b0 = BitConverter.GetBytes(block0);
             byte[] b1 = BitConverter.GetBytes(block1);
