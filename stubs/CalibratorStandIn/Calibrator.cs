@@ -2,10 +2,10 @@
 // a socat pty pair (stubs/serial/standin.sh), it is a Modbus RTU slave at address 25 on
 // stdin/stdout. Its holding registers follow the project's RegisterMap: identity (machine id
 // 0x7F00, or the hex id of its argument, firmware, hardware, serial number), a measure block, a
-// generation block and the ramp registers. Function 3 reads, 6 and 16 write and keep; a write to the command register applies
-// the command with its arguments from Aux1/Aux2/Aux3. Function 20 (file 1) serves a datalogger,
-// and the text bootloader ("boot get", "boot sig", "boot fls") takes a firmware image. What it
-// applies and receives is written to stderr.
+// generation block and the ramp registers. Function 3 reads, 6 and 16 write and keep; a write to
+// the command register applies the command with its arguments from Aux1/Aux2/Aux3. Function 20
+// (file 1) serves a datalogger, and the text bootloader ("boot get", "boot sig", "boot fls")
+// takes a firmware image. What it applies and receives is written to stderr.
 using System;
 using System.Collections.Concurrent;
 using System.Collections.Generic;
