@@ -1112,7 +1112,7 @@ Partial Public Class clsCtrObj
             ' A valid value is "R" followed by three digits, such as "R123". A shorter value
             ' padded with zero bytes, such as "R1", decodes with NUL characters in the last
             ' positions and fails.
-            If (VS_PRO(0) = "R" And IsNumeric(VS_PRO(1)) And IsNumeric(VS_PRO(2)) And IsNumeric(VS_PRO(3))) = True Then
+            If VS_PRO.Length >= 4 AndAlso (VS_PRO(0) = "R" And IsNumeric(VS_PRO(1)) And IsNumeric(VS_PRO(2)) And IsNumeric(VS_PRO(3))) = True Then
                 validate = True
             Else
                 validate = False
