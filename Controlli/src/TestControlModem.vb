@@ -30,14 +30,15 @@ Public Class TestControlModem
         If ports.Length > 0 Then
             cmbPorts.SelectedIndex = 0
         End If
-        btnOpen.Visible = True
+        btnOpen.Visible = Not btnClose.Visible
         cmbBaudRate.Visible = True
         Label4.Visible = True
     End Sub
 
     Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
-        ' A port and a speed must be selected in the lists, since SelectedIndex is -1 otherwise.
+        ' A port and a speed must be selected in the lists; otherwise nothing happens.
         ' Line settings are fixed at 8 data bits, no parity, one stop bit and no handshake.
+        If cmbPorts.SelectedIndex < 0 OrElse cmbBaudRate.SelectedIndex < 0 Then Exit Sub
         mCom.Serial_Open(CStr(cmbPorts.Items(cmbPorts.SelectedIndex)), CInt(cmbBaudRate.Items(cmbBaudRate.SelectedIndex)), IO.Ports.Parity.None, 8, IO.Ports.StopBits.One, 1000, IO.Ports.Handshake.None)
         btnOpen.Visible = False
         btnClose.Visible = True
@@ -116,9 +117,12 @@ Public Class TestControlModem
                 MessageBox.Show("Error on End call", "Error", MessageBoxButtons.OK)
             End If
         ElseIf Tab = 6 Then
-            ' The message number must parse as an Integer, or Integer.Parse throws before any
+            ' The message number must parse as an Integer, or an error is shown and no
             ' command is sent.
-            If mModem.Cancella_SMS(Integer.Parse(txtDelSMSnumb.Text)) <> 0 Then
+            Dim numSMS As Integer
+            If Not Integer.TryParse(txtDelSMSnumb.Text, numSMS) Then
+                MessageBox.Show("Invalid SMS number", "Error", MessageBoxButtons.OK)
+            ElseIf mModem.Cancella_SMS(numSMS) <> 0 Then
                 MessageBox.Show("Error on Delete SMS", "Error", MessageBoxButtons.OK)
             End If
         End If

@@ -33,7 +33,14 @@ Public Class SerialModemTests
         Using modem As New StandIn("/dev/ttyUSB11", ModemExe)
             Dim ctl As New TestControlModem
             Using Gui.Host(ctl)
+                ' With no speed picked, Open does nothing.
+                ctl.btnGetSerialPorts.PerformClick()
+                ctl.cmbBaudRate.SelectedIndex = -1
+                ctl.btnOpen.PerformClick()
+                Assert.False(ctl.btnClose.Visible)
                 Gui.OpenPort(ctl.cmbPorts, ctl.cmbBaudRate, ctl.btnGetSerialPorts, ctl.btnOpen, modem.Device)
+                ctl.btnGetSerialPorts.PerformClick()
+                Assert.False(ctl.btnOpen.Visible)
                 ctl.TabControl1.SelectedIndex = 2
                 ctl.txtSMSnumb.Text = "+393331234567"
                 ctl.txtSMS.Text = "Reading at 12:00"
