@@ -48,7 +48,7 @@ Public Class TestControlSeriale
             cmbPorts.SelectedIndex = 0
         End If
 
-        btnOpen.Visible = True
+        btnOpen.Visible = Not btnClose.Visible
         cmbBaudRate.Visible = True
         Label4.Visible = True
     End Sub

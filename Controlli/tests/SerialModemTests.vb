@@ -10,6 +10,9 @@ Public Class SerialModemTests
             Dim ctl As New TestControlSeriale
             Using Gui.Host(ctl)
                 Gui.OpenPort(ctl.cmbPorts, ctl.cmbBaudRate, ctl.btnGetSerialPorts, ctl.btnOpen, modem.Device)
+                ' Listing the ports again while the port is open keeps Open hidden.
+                ctl.btnGetSerialPorts.PerformClick()
+                Assert.False(ctl.btnOpen.Visible)
                 ctl.txtSend.Text = "65 84 13"
                 ctl.btnSend.PerformClick()
                 Gui.Pump(700)
