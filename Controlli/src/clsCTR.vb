@@ -115,7 +115,7 @@ Public Class clsCTR
     Dim mPassword() As Byte = {&H0, &H0, &H0, &H0, &H0, &H1}
 
     Dim mWakeUp(19) As Byte
-    Dim mRetry As Integer = 0
+    Dim mRetry As Integer = 1
     Dim mTimeout As Integer = 200
     Dim mSMS As Boolean = False
     Dim mPhoneNumber As String
@@ -178,7 +178,7 @@ Public Class clsCTR
 
 
         objectList.Add(&H250, "Tot_Vcor_f1")
-        objectList.Add(&H251, "Tot_Vcor_f3")
+        objectList.Add(&H251, "Tot_Vcor_f2")
         objectList.Add(&H252, "Tot_Vcor_f3")
         objectList.Add(&H253, "Tot_Vpre_f1")
         objectList.Add(&H254, "Tot_Vpre_f2")
@@ -315,7 +315,7 @@ Public Class clsCTR
         End Get
         Set(ByVal Value As Byte())
 
-            If Value.Length < 9 Then
+            If Value.Length = 8 Then
                 mProfileKey = Value
             Else
                 Throw New ApplicationException(CTR_error_profileKey_not_allowed)

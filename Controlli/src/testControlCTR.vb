@@ -37,14 +37,13 @@ Partial Public Class TestControlCTR
 
     ''' <summary>
     ''' Opens the port at the chosen speed with txtTimeout, and joins it to the clsCTR with the
-    ''' meter address of txtAddr. One attempt per request: the clsCTR default of 0 sends nothing.
+    ''' meter address of txtAddr.
     ''' </summary>
     Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
         If cmbPorts.SelectedIndex < 0 OrElse cmbBaudRate.SelectedIndex < 0 Then Exit Sub
         mCom.Serial_Open(CStr(cmbPorts.Items(cmbPorts.SelectedIndex)), CInt(cmbBaudRate.Items(cmbBaudRate.SelectedIndex)), System.IO.Ports.Parity.None, 8, System.IO.Ports.StopBits.One, CInt(txtTimeout.Text), System.IO.Ports.Handshake.None)
         mCTR.CTR_setSerial(mCom)
         mCTR.Timeout = CInt(txtTimeout.Text)
-        mCTR.nRetry = 1
         mCTR.mAddress.objValNum = CInt(txtAddr.Text)
     End Sub
 
