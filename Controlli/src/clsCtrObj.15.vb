@@ -694,10 +694,9 @@ Partial Public Class clsCtrObj
         'Pin
         Public Property objValPIN() As String
             Get
-                ' Decodes all seven bytes. The result starts with the length byte as a character
-                ' and ends with any zero padding as U+0000 characters, so callers wanting only the
-                ' digits must strip them.
-                Return utf8.GetString(objValue)
+                ' Decodes bytes 1 to 6 only. The length byte and the trailing zero padding are
+                ' left out of the result.
+                Return utf8.GetString(objValue, 1, objValue.Length - 1).TrimEnd(ChrW(0))
             End Get
             Set(ByVal value As String)
                 ' At most six UTF-8 bytes fit after the length byte, and a character above U+007F
@@ -769,7 +768,7 @@ Partial Public Class clsCtrObj
         'Pin Default
         Public Property objDefPIN() As String
             Get
-                Return utf8.GetString(objDefault)
+                Return utf8.GetString(objDefault, 1, objDefault.Length - 1).TrimEnd(ChrW(0))
             End Get
             Set(ByVal value As String)
                 Dim c As Byte() = utf8.GetBytes(value)
@@ -1563,7 +1562,7 @@ Partial Public Class clsCtrObj
                 Return objQualificator
             End Get
             Set(ByVal value As Byte)
-                If value >= 0 And value < 256 Then
+                If value >= 0 And value < 7 Then
                     objQualificator = value
                 Else
                     Throw New ApplicationException(CTR_error_Qualificator_not_allowed)
@@ -1577,9 +1576,9 @@ Partial Public Class clsCtrObj
                 Return objValue(0)
             End Get
             Set(ByVal value As Byte)
-                ' And binds tighter than Or, so the accepted types are 0 to 9 and 128 to 254. 255,
-                ' listed above as the empty string, is rejected by this setter.
-                If value >= 0 And value <= 9 Or value >= 128 And value <= 254 Then
+                ' And binds tighter than Or, so the accepted types are 0 to 9, 128 to 254, and 255,
+                ' listed above as the empty string.
+                If value >= 0 And value <= 9 Or value >= 128 And value <= 254 Or value = 255 Then
                     objValue(0) = value
                 Else
                     Throw New ApplicationException(CTR_error_Qualificator_not_allowed)

@@ -71,9 +71,9 @@ Partial Public Class clsCtrObj
             End Get
             Set(ByVal Value As Byte)
                 ' This class accepts default type codes 0 to 9, wider than the 0 to 6 of the other
-                ' text classes. Codes 128 to 254 are accepted as well.
+                ' text classes. Codes 128 to 254 are accepted as well, and 255, the empty string.
                 If (Value >= 0 And Value <= 9) Or _
-                       (Value >= 128 And Value <= 254) Then
+                       (Value >= 128 And Value <= 254) Or Value = 255 Then
                     objDefault(0) = Value
                 Else
                     Throw New ApplicationException(CTR_error_Qualificator_not_allowed)
