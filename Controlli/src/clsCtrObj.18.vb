@@ -49,8 +49,8 @@ Partial Public Class clsCtrObj
             Set(ByVal value As Integer)
                 If value >= &H0 And value < &H100000000& Then
                     Dim temp() As Byte = BitConverter.GetBytes(CInt(value))
-                    objDefault(0) = temp(3)
-                    objDefault(1) = temp(2)
+                    objDefault(0) = temp(1)
+                    objDefault(1) = temp(0)
                 Else
                     Throw New ApplicationException(clsCtrObj.CTR_error_value_not_allowed)
                 End If
@@ -118,10 +118,10 @@ Partial Public Class clsCtrObj
         'Nome variabile
         Public Property objValName() As String
             Get
-                ' Decodes all 19 bytes and keeps the first 10 characters, so the NUL padding stays
-                ' in the result. For example, "AB" comes back as "AB" followed by eight NUL
-                ' characters, and callers comparing names need to trim them.
-                Return utf8.GetString(objValue).Substring(0, 10)
+                ' Decodes only the first 10 bytes, so the NUL padding stays in the result. For
+                ' example, "AB" comes back as "AB" followed by eight NUL characters, and callers
+                ' comparing names need to trim them.
+                Return utf8.GetString(objValue, 0, 10)
             End Get
             Set(ByVal value As String)
                 ' The limit applies to encoded bytes, not characters. "ABCDEFGHIJ" fits, while six
@@ -269,7 +269,7 @@ Partial Public Class clsCtrObj
             Get
                 ' Same decoding as objValName, applied to the default bytes, so NUL padding is
                 ' kept here too.
-                Return utf8.GetString(objDefault).Substring(0, 10)
+                Return utf8.GetString(objDefault, 0, 10)
             End Get
             Set(ByVal value As String)
                 ' Same 10-byte limit and NUL padding as objValName.
