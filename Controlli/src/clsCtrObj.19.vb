@@ -18,8 +18,8 @@ Partial Public Class clsCtrObj
                 ' Returns a copy. Changes to the returned array do not reach the record; write
                 ' them back through the setter.
                 Dim i As Integer
-                Dim val(16) As Byte
-                For i = 0 To 16
+                Dim val(15) As Byte
+                For i = 0 To 15
                     val(i) = objValue(7 + i)
                 Next
                 Return val
@@ -45,8 +45,8 @@ Partial Public Class clsCtrObj
         Public Property objValSecondP() As Byte()
             Get
                 Dim i As Integer
-                Dim val(16) As Byte
-                For i = 0 To 16
+                Dim val(15) As Byte
+                For i = 0 To 15
                     val(i) = objValue(24 + i)
                 Next
                 Return val
@@ -94,8 +94,8 @@ Partial Public Class clsCtrObj
         Public Property objValGP() As Byte()
             Get
                 Dim i As Integer
-                Dim val(29) As Byte
-                For i = 0 To 29
+                Dim val(28) As Byte
+                For i = 0 To 28
                     val(i) = objValue(43 + i)
                 Next
                 Return val
@@ -245,8 +245,8 @@ Partial Public Class clsCtrObj
         Public Property objDefFirstP() As Byte()
             Get
                 Dim i As Integer
-                Dim val(16) As Byte
-                For i = 0 To 16
+                Dim val(15) As Byte
+                For i = 0 To 15
                     val(i) = objDefault(7 + i)
                 Next
                 Return val
@@ -266,8 +266,8 @@ Partial Public Class clsCtrObj
         Public Property objDefSecondP() As Byte()
             Get
                 Dim i As Integer
-                Dim val(16) As Byte
-                For i = 0 To 16
+                Dim val(15) As Byte
+                For i = 0 To 15
                     val(i) = objDefault(24 + i)
                 Next
                 Return val
@@ -303,8 +303,8 @@ Partial Public Class clsCtrObj
         Public Property objDefGP() As Byte()
             Get
                 Dim i As Integer
-                Dim val(29) As Byte
-                For i = 0 To 29
+                Dim val(28) As Byte
+                For i = 0 To 28
                     val(i) = objDefault(43 + i)
                 Next
                 Return val
