@@ -110,7 +110,8 @@ Partial Public Class clsCtrObj
             End Get
             Set(ByVal Value As Integer)
                 If Value >= 0 And Value < &H100 Then
-                    objValue(0) = Value
+                    objValue(0) = 0
+                    objValue(1) = Value
                 Else
                     Throw New ApplicationException(CTR_error_value_not_allowed)
                 End If
@@ -153,7 +154,8 @@ Partial Public Class clsCtrObj
             End Get
             Set(ByVal Value As Integer)
                 If Value >= 0 And Value < &H100 Then
-                    objDefault(0) = Value
+                    objDefault(0) = 0
+                    objDefault(1) = Value
                 Else
                     Throw New ApplicationException(CTR_error_value_not_allowed)
                 End If
@@ -993,9 +995,9 @@ Partial Public Class clsCtrObj
 
         Public Property objValSerial() As String
             Get
-                ' The serial is characters 7 to 22 of the decoded buffer. The same
-                ' one-byte-per-character condition as objValType applies.
-                objValSerial = utf8.GetString(objValue).Substring(7, 16)
+                ' The serial is bytes 7 to 22 of the buffer, decoded on their own so the
+                ' caliber bytes cannot shift it.
+                objValSerial = utf8.GetString(objValue, 7, 16)
             End Get
             Set(ByVal Value As String)
                 Dim objBuff() As Byte
@@ -1089,7 +1091,7 @@ Partial Public Class clsCtrObj
         Public Property objDefSerial() As String
             Get
                 ' Same slicing as objValSerial, applied to the default buffer.
-                objDefSerial = utf8.GetString(objDefault).Substring(7, 16)
+                objDefSerial = utf8.GetString(objDefault, 7, 16)
             End Get
             Set(ByVal Value As String)
                 Dim objBuff() As Byte
