@@ -61,14 +61,15 @@ Public Class clsLog
             Dim mLogNew As ArrayList = New ArrayList(newdim)
             Dim mLogDateNew As ArrayList = New ArrayList(newdim)
             ' Keeps the newest newdim entries: with 100 entries and newdim 30, indexes 70-99
-            ' survive. mMaxEvent is unchanged, so later additions still trim against the
-            ' constructor's dimension.
+            ' survive. mMaxEvent becomes newdim, so later additions trim against the new
+            ' dimension.
             For cont As Integer = If(mLog.Count > newdim, mLog.Count - newdim, 0) To mLog.Count - 1
                 mLogNew.Add(mLog(cont))
                 mLogDateNew.Add(mLogDate(cont))
             Next
             mLog = mLogNew
             mLogDate = mLogDateNew
+            mMaxEvent = newdim
         End SyncLock
     End Sub
 
