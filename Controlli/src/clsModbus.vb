@@ -408,8 +408,8 @@ Public Class clsModbus
             'Send & Receive
             arrReply = Send_Request(arrRequest, 4 + Nrecord * 2)
             If arrReply.Length > 0 Then
-                ReDim retValue(Nrecord * 8 - 1)
-                For n As Integer = 0 To Nrecord * 8 - 1
+                ReDim retValue(Nrecord - 1)
+                For n As Integer = 0 To Nrecord - 1
                     retValue(n) = arrReply(5 + (n * 2)) * 256 + arrReply(6 + (n * 2))
                 Next
             Else

@@ -143,11 +143,14 @@ static class Calibrator
                 Send(request.Take(6).ToArray());
                 break;
             case 20:
-                int file = Word(request, 4), block = Word(request, 6), records = Word(request, 8);
+                int file = Word(request, 4), block = Word(request, 6), words = Word(request, 8);
                 if (request[3] != 6 || file != 1) { Send(Address, 0x94, 2); break; }
-                var data = new List<byte> { Address, 20, (byte)(2 + records * RecordWords * 2), (byte)(1 + records * RecordWords * 2), 6 };
-                for (int r = block * records; r < (block + 1) * records; r++)
-                    foreach (ushort w in Record(r)) data.AddRange(new[] { (byte)(w >> 8), (byte)w });
+                var data = new List<byte> { Address, 20, (byte)(2 + words * 2), (byte)(1 + words * 2), 6 };
+                for (int w = block * words; w < (block + 1) * words; w++)
+                {
+                    ushort word = Record(w / RecordWords)[w % RecordWords];
+                    data.AddRange(new[] { (byte)(word >> 8), (byte)word });
+                }
                 Send(data.ToArray());
                 break;
         }

@@ -68,9 +68,8 @@ namespace it.dratefen.calibrator.desktop.models
                 if (nullBlock(block)) break;
                 values.AddRange(block);
             }
-            // Each record is 8 words; if the total is not a multiple of 8, GetRange throws on the
-            // last partial record.
-            for (int i = 0; i < values.Count; i += 8)
+            // Each record is 8 words; a partial record left at the end is not read.
+            for (int i = 0; i + 8 <= values.Count; i += 8)
             {
                 processBlock(values.GetRange(i, 8));
             }
