@@ -534,16 +534,18 @@ Public Class clsModem
         'se c'è una risposta parte la lettura e verifica dell'esito
         'altrimenti aspetto fino al timeout
         Do
-            If mLastReplies.Count > 0 Then
-                ret = t.GetString(CType(mLastReplies(0), Byte()))
-                mLastReplies.RemoveAt(0)
-                Return ret
-            Else
-                If Now.Subtract(starttime).TotalMilliseconds > mTimeout Then
-                    ret = ""
+            SyncLock mLastReplies
+                If mLastReplies.Count > 0 Then
+                    ret = t.GetString(CType(mLastReplies(0), Byte()))
+                    mLastReplies.RemoveAt(0)
                     Return ret
+                Else
+                    If Now.Subtract(starttime).TotalMilliseconds > mTimeout Then
+                        ret = ""
+                        Return ret
+                    End If
                 End If
-            End If
+            End SyncLock
         Loop
 
     End Function
@@ -628,7 +630,9 @@ Public Class clsModem
     ''' Only parsed replies are dropped; raw bytes not yet split into lines stay in mRxBuffer.
     ''' </summary>
     Private Sub resetReplies()
-        Me.mLastReplies.Clear()
+        SyncLock mLastReplies
+            Me.mLastReplies.Clear()
+        End SyncLock
     End Sub
 
     Public Sub New()
@@ -673,7 +677,9 @@ Public Class clsModem
                         For j = 0 To rxByte.Length - 1
                             rxByte(j) = mRxBuffer(2 + j)
                         Next
-                        mLastReplies.Add(rxByte)
+                        SyncLock mLastReplies
+                            mLastReplies.Add(rxByte)
+                        End SyncLock
                         If Not mLog Is Nothing Then
                             Dim myhex As String = ""
                             Dim i1 As Integer
@@ -730,7 +736,9 @@ Public Class clsModem
                                 For j = 0 To rxByte.Length - 1
                                     rxByte(j) = mRxBuffer(j)
                                 Next
-                                mLastReplies.Add(rxByte)
+                                SyncLock mLastReplies
+                                    mLastReplies.Add(rxByte)
+                                End SyncLock
                                 If Not mLog Is Nothing Then
                                     Dim myhex As String = ""
                                     Dim i1 As Integer
