@@ -31,8 +31,6 @@ Public Class TestControlPOP3
         txtEmail.Text = ""
         If arr Is Nothing Then Exit Sub
         For k = 1 To arr.Count
-            ' Pieces after the first still begin with the LF left by the split, so this adds line
-            ' breaks to those already there.
             txtEmail.AppendText(arr(k - 1) & vbCrLf)
         Next
     End Sub

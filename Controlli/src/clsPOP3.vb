@@ -101,7 +101,7 @@ Public Class clsPOP3
             'leggo il BODY 
             Dim body As String = eml.MessageBody(0)
             'estraggo gli elementi del body
-            Dim arsplit = body.Split(vbCr)
+            Dim arsplit = body.Replace(vbCrLf, vbCr).Split(vbCr)
             'per debug (mi converto in ARRAYLIST)
             Dim arBody As New ArrayList(arsplit.Length)
             For i As Integer = 0 To arsplit.Length - 1 Step 1

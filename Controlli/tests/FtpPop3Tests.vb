@@ -131,8 +131,7 @@ Public Class FtpPop3Tests
         pop3.setPOP3server("127.0.0.1", 110, "user01", Password, 5000)
         Assert.Equal(1, pop3.getPOP3emails())
         Assert.Equal("Test 1", pop3.getEmailSubject(1))
-        ' Split on CR, the body's lines keep the LF of their CRLF.
-        Assert.Equal({"Meter 1", vbLf & "Reading 11", vbLf}, pop3.getEmailBody(1).Cast(Of String))
+        Assert.Equal({"Meter 1", "Reading 11", ""}, pop3.getEmailBody(1).Cast(Of String))
         Dim eml = Path.GetTempFileName()
         pop3.getEmailMessage(1).SaveToMIMEEmailFile(eml, True)
         Assert.Contains("Subject: Test 1", File.ReadAllText(eml))
