@@ -335,7 +335,7 @@ Partial Public Class clsCtrObj
         ''' </summary>
         Private objValue(2) As Byte
         Private objAccess As Byte = 15
-        Private objDefault() As Byte = {1, 1, &H10}
+        Private objDefault() As Byte = {1, 1, 10}
 
 
         Public ReadOnly Property objId() As Byte()

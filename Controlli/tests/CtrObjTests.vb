@@ -16,4 +16,11 @@ Public Class CtrObjTests
         Assert.Throws(Of ApplicationException)(Sub() q.objQlf = 7)
         Assert.Equal(3, q.objQlf)
     End Sub
+
+    <Fact>
+    Public Sub PeriodDefaultsPassTheirOwnRules()
+        Dim p As New clsCtrObj.PerFat
+        p.objValBytes = CType(p.objDefBytes.Clone(), Byte())
+        Assert.True(p.validate())
+    End Sub
 End Class
