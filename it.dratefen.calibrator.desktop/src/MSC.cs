@@ -162,6 +162,8 @@ namespace it.dratefen.calibrator.desktop
             catch (Exception e)
             {
                 Logs.Error("[MSC -> Reload()] {0}", e.Message);
+                conn.Disconnect();
+                throw;
             }
             
         }

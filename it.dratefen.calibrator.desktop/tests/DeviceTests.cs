@@ -1,5 +1,7 @@
 using System;
 using System.Collections.Generic;
+using System.Diagnostics;
+using System.IO;
 using System.Linq;
 using System.Security.Cryptography;
 using System.Text.RegularExpressions;
@@ -193,6 +195,23 @@ public class DeviceTests : IClassFixture<CalibratorStandIn>
             msc.Close();
             Assert.False(msc.Connected);
         });
+    }
+
+    [Fact]
+    public void ConnectToADeviceThatDoesNotAnswerFails()
+    {
+        const string port = "/dev/ttyUSB21";
+        MSC msc;
+        using (new CalibratorStandIn(port)) { msc = new MSC(port); msc.Close(); }
+        // A pty whose program never answers.
+        var silent = Process.Start("socat", "PTY,link=" + port + ",raw,echo=0 EXEC:'sleep 120'");
+        for (int i = 0; i < 100 && !File.Exists(port); i++) Thread.Sleep(100);
+        try
+        {
+            Assert.ThrowsAny<Exception>(() => msc.Connect());
+            Assert.False(msc.Connected);
+        }
+        finally { Process.Start("kill", silent.Id.ToString()).WaitForExit(); silent.WaitForExit(5000); }
     }
 
     [Fact]
