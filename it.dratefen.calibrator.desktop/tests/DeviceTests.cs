@@ -9,6 +9,7 @@ using System.Threading;
 using it.dratefen.calibrator.desktop;
 using it.dratefen.calibrator.desktop.models;
 using it.dratefen.calibrator.desktop.models.Modes;
+using it.dratefen.calibrator.desktop.models.Registers;
 using Xunit;
 
 /// <summary>
@@ -82,6 +83,17 @@ public class DeviceTests : IClassFixture<CalibratorStandIn>
             Assert.Equal(2, msc.Ramps.Type);
             Assert.Equal(4, msc.Ramps.LastPointId);
             Assert.Equal(new[] { 250, 500, 750, 1000, 1250 }, msc.Ramps.Points.Take(5));
+
+            // Reads added one at a time while the bus polls.
+            var statuses = new List<TaskStatus>();
+            msc.Bus.OnChangeStatus += (s, e) => { lock (statuses) statuses.Add(msc.Bus.Status); };
+            for (ushort register = 1000; register < 1020; register++)
+            {
+                msc.Bus.addRead(new ModbusRegister { Register = register, Length = 1 });
+                Thread.Sleep(37);
+            }
+            Settle(msc);
+            lock (statuses) Assert.DoesNotContain(TaskStatus.ERROR, statuses);
         });
     }
 
@@ -99,6 +111,9 @@ public class DeviceTests : IClassFixture<CalibratorStandIn>
             Assert.Same(pt100, msc.Mode.Modality);
             Assert.Equal(pt100.Code, msc.Status.Value);
             Assert.Contains("command 1 applied with " + pt100.Code + " ", device.Output);
+            msc.Bus.addCommand(RegisterCommands.CHANGE_STATUS, new ushort[] { pt100.Code, 7, 9 });
+            Settle(msc);
+            Assert.Contains("command 1 applied with " + pt100.Code + " 7 9", device.Output);
         });
     }
 
@@ -192,6 +207,18 @@ public class DeviceTests : IClassFixture<CalibratorStandIn>
             Settle(msc);
             Assert.True(msc.Connected);
             Assert.Equal(sent + 1, Count("command 1 applied with " + mode.Code + " "));
+
+            // Paused from a refresh, while its polling cycle is still under way.
+            var paused = new ManualResetEvent(false);
+            EventHandler pause = null;
+            pause = (s, e) => { msc.OnRefreshed -= pause; msc.Pause(); paused.Set(); };
+            msc.OnRefreshed += pause;
+            Assert.True(paused.WaitOne(10000));
+            Thread.Sleep(1000);
+            Assert.Equal(TaskStatus.BUS_PAUSED, msc.Bus.Status);
+            msc.Connect();
+            Settle(msc);
+            Assert.Equal(sent + 2, Count("command 1 applied with " + mode.Code + " "));
             msc.Close();
             Assert.False(msc.Connected);
         });

@@ -127,8 +127,11 @@ namespace it.dratefen.calibrator.desktop.models
         private void ChangeStatus(TaskStatus status)
         {
             // Once in ERROR, an idle update is ignored so the error stays visible across later
-            // cycles. Any other status replaces it.
-            if (!((this.status == TaskStatus.ERROR) && (status == TaskStatus.BUS_IDLE)))
+            // cycles. A pause stays until Resume and a stop until the worker leaves its loop. Any
+            // other status replaces it.
+            if (!((this.status == TaskStatus.ERROR) && (status == TaskStatus.BUS_IDLE))
+                && this.status != TaskStatus.BUS_PAUSED
+                && !(this.status == TaskStatus.BUS_STOPPED && status != TaskStatus.BUS_STARTING))
             {
                 this.status = status;
                 this.OnChangeStatus?.Invoke(this, null);
@@ -163,11 +166,11 @@ namespace it.dratefen.calibrator.desktop.models
                 {
                     this.ChangeStatus(TaskStatus.BUS_READING);
                     Logs.Debug("READING {0} FROM CHANNEL {1}...", ReadQueue.Count(), channel);
-                    // Snapshot taken before reading. Its reads leave the list only after every read
-                    // succeeded, so a failure keeps them for the next pass, and reads queued
-                    // meanwhile wait for it.
+                    // Snapshots taken before reading, so reads queued meanwhile wait for the next
+                    // pass. The one-off reads leave the list only after every read succeeded, so a
+                    // failure keeps them for the next pass.
                     var onceQueue = HelperList.CloneList(this.ReadOnceQueue);
-                    foreach (ModbusRegister reg in this.ReadQueue.Keys)
+                    foreach (ModbusRegister reg in HelperList.CloneDictionary(this.ReadQueue).Keys)
                     {
                         AddToMap(reg);
                     }
@@ -282,8 +285,10 @@ namespace it.dratefen.calibrator.desktop.models
             {
                 return;
             }
-            // Each start opens all channels again until the first read pass completes.
+            // Each start opens all channels again until the first read pass completes, and
+            // leaves a stop that had to abort the worker.
             boot = false;
+            this.status = TaskStatus.BUS_STARTING;
             this.cancel_task = new CancellationTokenSource();
             this.task = Task.Factory.StartNew(new Action(taskEntry), this.cancel_task.Token);
         }
@@ -346,7 +351,7 @@ namespace it.dratefen.calibrator.desktop.models
             if (data.Length >= 2)
                 this.conn.Write(RegisterMap.Aux2, new ushort[] { data[1] });
             if (data.Length >= 3)
-                this.conn.Write(RegisterMap.Aux3, new ushort[] { data[3], data[2] });
+                this.conn.Write(RegisterMap.Aux3, data.Length >= 4 ? new ushort[] { data[3], data[2] } : new ushort[] { data[2] });
             Thread.Sleep(50);
             this.conn.Write(reg, new ushort[] { command });
         }
